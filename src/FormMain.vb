@@ -146,6 +146,7 @@ Public Class FormMain
             If func = 0 Then
                 listPlayList.Enabled = False
                 btnStart.Text = "停止"
+                btnStart.Enabled = True
                 btnExit.Enabled = False
                 btnSelect.Enabled = False
                 appexit = False
@@ -327,14 +328,14 @@ Public Class FormMain
 
             If cbPicFolder.Checked Then
                 Dim rnd As New Random
-                Dim kari As Integer = rnd.Next(0, UBound(filelist))
+                Dim kari As Integer = rnd.Next(0, UBound(filelist) + 1)
                 Dim filename As String = filelist(kari)
                 FileCopy(filename, "c:\google.jpg")
             Else
                 ret = getImageUrl(buf, 1)   'WEBページから取得した画像ファイル名をコピーする
                 If ret = False Then
                     Dim rnd As New Random
-                    Dim kari As Integer = rnd.Next(0, UBound(filelist))    'ダウンロードに失敗した場合に備え、あらかじめ用意しておいた画像を
+                    Dim kari As Integer = rnd.Next(0, UBound(filelist) + 1)    'ダウンロードに失敗した場合に備え、あらかじめ用意しておいた画像を
                     Dim filename As String = filelist(kari)                'c:\google.jpgにコピーしておく
                     FileCopy(filename, "c:\google.jpg")
                 End If
@@ -549,7 +550,7 @@ Public Class FormMain
     ''' </summary>
     Public Sub exception()
         Dim rnd As New Random
-        Dim kari As Integer = rnd.Next(0, UBound(filelist))
+        Dim kari As Integer = rnd.Next(0, UBound(filelist) + 1)
         Dim filename As String = filelist(kari)
         FileCopy(filename, "c:\google.jpg")
     End Sub

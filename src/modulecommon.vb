@@ -60,8 +60,7 @@ Module modulecommon
         Dim k As Long = 0
         For Each itm As String In files
             ReDim Preserve filelist(CInt(k))
-            ' Each entry keeps a trailing newline.
-            filelist(CInt(k)) = itm + Environment.NewLine
+            filelist(CInt(k)) = itm
             k += 1
             My.Application.DoEvents()
         Next

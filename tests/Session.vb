@@ -78,6 +78,11 @@ Public NotInheritable Class Session
         Form.btnStart.PerformClick()
     End Sub
 
+    ''' <summary>Ticks a check box as a user's click does, which fires its Click handler.</summary>
+    Public Shared Sub Tick(box As CheckBox)
+        GetType(CheckBox).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
+    End Sub
+
     Private Sub answerer_Tick(sender As Object, e As EventArgs) Handles answerer.Tick
         For Each open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
             If open IsNot Form AndAlso open.Visible AndAlso answered.Add(open) Then

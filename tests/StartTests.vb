@@ -1,3 +1,4 @@
+Imports System.IO
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -31,6 +32,61 @@ Public Class StartTests
             Assert.True(session.Form.btnStart.Enabled)
             Assert.Equal("", session.Form.ToolStripStatusLabel1.Text)
             Assert.Equal(2, Global.FavPicsArtWork.modulecommon.filelist.Length)
+        End Using
+    End Sub
+
+    ' Job 3: the chosen folder's .jpg files, subfolders too, make the picture list.
+    <Fact>
+    Public Sub ChosenFolderMakesThePictureList()
+        Using session As New Session
+            session.Playlist("Music", "Artist|Album|Song|1")
+            session.Picture("\", "one.jpg", 1)
+            session.Picture(Path.Combine("chosen", "deep"), "two.jpg", 2)
+            session.Picture("chosen", "three.jpg", 3)
+            File.WriteAllText(Path.Combine(session.Folder, "chosen", "notes.txt"), "")
+            session.Start()
+            Dim chosen As String = Path.Combine(session.Folder, "chosen")
+            Global.FavPicsArtWork.modulecommon.makeFileList(chosen)
+            Assert.Equal({Path.Combine(chosen, "three.jpg"), Path.Combine(chosen, "deep", "two.jpg")}, Global.FavPicsArtWork.modulecommon.filelist)
+        End Using
+    End Sub
+
+    ' Job 4: the mode rules.
+    <Fact>
+    Public Sub ModeRules()
+        Using session As New Session
+            session.Playlist("Music", "Artist|Album|Song|1")
+            session.Picture("\", "one.jpg", 1)
+            session.Start()
+            Dim form As FormMain = session.Form
+            Dim modes As Func(Of Boolean()) = Function() {form.cbArtist.Checked, form.cbAlbum.Checked, form.cbSong.Checked, form.cbKeyword.Checked, form.cbPicFolder.Checked, form.cbDelete.Checked}
+            Session.Tick(form.cbKeyword)
+            Session.Tick(form.cbPicFolder)
+            Session.Tick(form.cbSong)
+            Assert.Equal({True, True, True, False, False, False}, modes())
+            form.tbKeyword.Text = "word"
+            Session.Tick(form.cbKeyword)
+            Assert.Equal({False, False, False, True, False, False}, modes())
+            form.tbFolder.Text = session.Folder
+            Session.Tick(form.cbPicFolder)
+            Assert.Equal({False, False, False, False, True, False}, modes())
+            Session.Tick(form.cbDelete)
+            Assert.Equal({False, False, False, False, False, True}, modes())
+            Assert.True(form.btnStart.Enabled)
+            Session.Tick(form.cbDelete)
+            Assert.False(form.btnStart.Enabled)
+        End Using
+    End Sub
+
+    ' Job 13: 終了 closes the program.
+    <Fact>
+    Public Sub ExitCloses()
+        Using session As New Session
+            session.Playlist("Music", "Artist|Album|Song|1")
+            session.Picture("\", "one.jpg", 1)
+            session.Start()
+            session.Form.btnExit.PerformClick()
+            Assert.True(session.Form.IsDisposed)
         End Using
     End Sub
 End Class
