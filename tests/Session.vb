@@ -10,7 +10,8 @@ Imports Xunit
 ''' <summary>
 ''' Runs the program's main form as My.Application does, in a working folder of its own: a library
 ''' for the iTunes stand-in (library/), the folder named \ that formload reads as Program Files, and
-''' an image-search stand-in serving search/. Every message box is answered and its text kept.
+''' an image-search stand-in serving search/, with a picture folder.jpg (5) in \ and the search
+''' pictures blue.jpg (10) and red.jpg (20). Every message box is answered and its text kept.
 ''' </summary>
 Public NotInheritable Class Session
     Implements IDisposable
@@ -31,6 +32,9 @@ Public NotInheritable Class Session
         Next
         Environment.CurrentDirectory = Folder
         Environment.SetEnvironmentVariable("ITUNES_LIBRARY", Path.Combine(Folder, "library"))
+        Picture("\", "folder.jpg", 5)
+        Picture("search", "blue.jpg", 10)
+        Picture("search", "red.jpg", 20)
     End Sub
 
     ''' <summary>Writes a playlist; each track is "artist|album|name|kind".</summary>
@@ -79,7 +83,7 @@ Public NotInheritable Class Session
     End Sub
 
     ''' <summary>Ticks a check box as a user's click does, which fires its Click handler.</summary>
-    Public Shared Sub Tick(box As CheckBox)
+    Public Sub Tick(box As CheckBox)
         GetType(CheckBox).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
     End Sub
 

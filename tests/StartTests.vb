@@ -11,7 +11,6 @@ Public Class StartTests
     Public Sub DisclaimerAnswerDecidesWhetherTheProgramGoesOn(answer As DialogResult)
         Using session As New Session With {.Answer = answer}
             session.Playlist("Music", "Artist|Album|Song|1")
-            session.Picture("\", "one.jpg", 1)
             session.Start()
             Assert.StartsWith("本製品は", session.Messages(0))
             Assert.Equal(answer = DialogResult.Yes, Not session.Form.IsDisposed)
@@ -24,7 +23,6 @@ Public Class StartTests
         Using session As New Session
             session.Playlist("Rock", "Artist|Album|Song|1")
             session.Playlist("Jazz", "Artist|Album|Song|1")
-            session.Picture("\", "one.jpg", 1)
             session.Picture("\/deep", "two.jpg", 2)
             session.Start()
             Assert.Equal({"Jazz", "Rock"}, session.Form.listPlayList.Items.Cast(Of String)())
@@ -40,7 +38,6 @@ Public Class StartTests
     Public Sub ChosenFolderMakesThePictureList()
         Using session As New Session
             session.Playlist("Music", "Artist|Album|Song|1")
-            session.Picture("\", "one.jpg", 1)
             session.Picture(Path.Combine("chosen", "deep"), "two.jpg", 2)
             session.Picture("chosen", "three.jpg", 3)
             File.WriteAllText(Path.Combine(session.Folder, "chosen", "notes.txt"), "")
@@ -56,24 +53,23 @@ Public Class StartTests
     Public Sub ModeRules()
         Using session As New Session
             session.Playlist("Music", "Artist|Album|Song|1")
-            session.Picture("\", "one.jpg", 1)
             session.Start()
             Dim form As FormMain = session.Form
             Dim modes As Func(Of Boolean()) = Function() {form.cbArtist.Checked, form.cbAlbum.Checked, form.cbSong.Checked, form.cbKeyword.Checked, form.cbPicFolder.Checked, form.cbDelete.Checked}
-            Session.Tick(form.cbKeyword)
-            Session.Tick(form.cbPicFolder)
-            Session.Tick(form.cbSong)
+            session.Tick(form.cbKeyword)
+            session.Tick(form.cbPicFolder)
+            session.Tick(form.cbSong)
             Assert.Equal({True, True, True, False, False, False}, modes())
             form.tbKeyword.Text = "word"
-            Session.Tick(form.cbKeyword)
+            session.Tick(form.cbKeyword)
             Assert.Equal({False, False, False, True, False, False}, modes())
             form.tbFolder.Text = session.Folder
-            Session.Tick(form.cbPicFolder)
+            session.Tick(form.cbPicFolder)
             Assert.Equal({False, False, False, False, True, False}, modes())
-            Session.Tick(form.cbDelete)
+            session.Tick(form.cbDelete)
             Assert.Equal({False, False, False, False, False, True}, modes())
             Assert.True(form.btnStart.Enabled)
-            Session.Tick(form.cbDelete)
+            session.Tick(form.cbDelete)
             Assert.False(form.btnStart.Enabled)
         End Using
     End Sub
@@ -83,7 +79,6 @@ Public Class StartTests
     Public Sub ExitCloses()
         Using session As New Session
             session.Playlist("Music", "Artist|Album|Song|1")
-            session.Picture("\", "one.jpg", 1)
             session.Start()
             session.Form.btnExit.PerformClick()
             Assert.True(session.Form.IsDisposed)
