@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Linq
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports FavPicsArtWork
@@ -27,9 +26,7 @@ Public NotInheritable Class Session
     Private WithEvents answerer As New Timer With {.Interval = 50}
 
     Public Sub New()
-        For Each part As String In {"library", "\", "search"}
-            Directory.CreateDirectory(Path.Combine(Folder, part))
-        Next
+        Directory.CreateDirectory(Path.Combine(Folder, "library"))
         Environment.CurrentDirectory = Folder
         Environment.SetEnvironmentVariable("ITUNES_LIBRARY", Path.Combine(Folder, "library"))
         Picture("\", "folder.jpg", 5)
