@@ -185,14 +185,13 @@ Public Class FormMain
                 End If
 
                 System.Threading.Thread.Sleep(300)
+
+                ' tbxStart shows the next track, so the next Start resumes after the last one done.
+                tbxStart.Text = ii + 1
+                ToolStripStatusLabel1.Text = CStr(ii) + " / " & Playlist.Tracks.count
                 If appexit = True Then
                     Exit For
                 End If
-
-                ' tbxStart is written only after the stop check. If a stop is seen after track 37,
-                ' the box still shows 36, and the next Start begins again at 36.
-                tbxStart.Text = ii
-                ToolStripStatusLabel1.Text = CStr(ii) + " / " & Playlist.Tracks.count
 
             Next
             ' Cleared so the next run doesn't skip its first album just because it matches this
@@ -231,9 +230,6 @@ Public Class FormMain
                         If StrConv(lastAlbum, VbStrConv.Lowercase) = StrConv(objs.album, VbStrConv.Lowercase) Then
                             Exit Function
                         End If
-                        ' lastAlbum is set before the kind and artist checks. A track skipped
-                        ' below still counts as the album's one picture.
-                        lastAlbum = objs.album
                     End If
                 End If
             End If
@@ -259,6 +255,9 @@ Public Class FormMain
             If objs.artist = "" Then
                 Exit Function
             End If
+            ' Set only after the kind and artist checks, so a skipped track doesn't count as the
+            ' album's one picture.
+            If cbTurbo.Checked And objs.album <> "" Then lastAlbum = objs.album
 
             'アートワークの検索結果
             Dim Artwork As Object = objs.Artwork
@@ -321,9 +320,10 @@ Public Class FormMain
     Sub dlGoogleImage(ByVal sname As String)
         Try
 
-            Dim st As IO.Stream = wc.OpenRead("http://images.google.co.jp/images?gbv=2&hl=ja&q=" & sname)
+            Dim st As IO.Stream = wc.OpenRead("http://images.google.co.jp/images?gbv=2&hl=ja&q=" & Uri.EscapeDataString(sname))
             Dim srsr As New StreamReader(st, Encoding.GetEncoding(51932))
             Dim buf As String = srsr.ReadToEnd()
+            st.Close()
             Dim ret As Boolean
 
             If cbPicFolder.Checked Then
@@ -348,7 +348,6 @@ Public Class FormMain
 
             '負荷を下げる為に遅延を入れる
             System.Threading.Thread.Sleep(300)
-            st.Close()
 
         Catch ex As Exception
             Debug.Print("dlGoogleImage " & Err.Description)
@@ -444,6 +443,7 @@ Public Class FormMain
             End If
             Me.Enabled = True
         Catch ex As Exception
+            Me.Enabled = True
             Debug.Print("Button2_Click " & Err.Description)
         End Try
 
@@ -541,7 +541,7 @@ Public Class FormMain
 
 
     Private Sub ListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles listPlayList.SelectedIndexChanged
-        btnStart.Enabled = True
+        checkCbox()
     End Sub
 
     ''' <summary>

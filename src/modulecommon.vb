@@ -58,6 +58,8 @@ Module modulecommon
         Dim files() As String = GetFilesMostDeep(path, "*.jpg")
         Dim strParam2 As String = String.Empty
         Dim k As Long = 0
+        ' The list holds this folder's pictures alone, none of an earlier folder's.
+        Erase filelist
         For Each itm As String In files
             ReDim Preserve filelist(CInt(k))
             filelist(CInt(k)) = itm

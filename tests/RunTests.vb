@@ -130,7 +130,7 @@ Public Class RunTests
     End Sub
 
     ' Job 12: 停止 during a run ends it after the current track, and the start number box shows
-    ' where to resume.
+    ' the next track, where to resume.
     <Fact>
     Public Sub StopEndsTheRunAfterTheCurrentTrack()
         Using session As New Session
@@ -141,7 +141,7 @@ Public Class RunTests
                              End Sub
             session.Run()
             Assert.Equal("中断しました！", session.Messages.Last())
-            Assert.Equal("1", session.Form.tbxStart.Text)
+            Assert.Equal("3", session.Form.tbxStart.Text)
             Assert.Equal("開始", session.Form.btnStart.Text)
             Assert.NotEmpty(session.Artwork("Blue|Sky|Two"))
             Assert.Empty(session.Artwork("Blue|Sky|Three"))

@@ -33,7 +33,8 @@ Public Class StartTests
         End Using
     End Sub
 
-    ' Job 3: the chosen folder's .jpg files, subfolders too, make the picture list.
+    ' Job 3: the chosen folder's .jpg files, subfolders too, make the picture list; a folder with none
+    ' leaves it empty.
     <Fact>
     Public Sub ChosenFolderMakesThePictureList()
         Using session As New Session
@@ -45,6 +46,8 @@ Public Class StartTests
             Dim chosen As String = Path.Combine(session.Folder, "chosen")
             Global.FavPicsArtWork.modulecommon.makeFileList(chosen)
             Assert.Equal({Path.Combine(chosen, "three.jpg"), Path.Combine(chosen, "deep", "two.jpg")}, Global.FavPicsArtWork.modulecommon.filelist)
+            Global.FavPicsArtWork.modulecommon.makeFileList(Path.Combine(session.Folder, "library"))
+            Assert.Null(Global.FavPicsArtWork.modulecommon.filelist)
         End Using
     End Sub
 
