@@ -427,7 +427,7 @@ Public Class FormMain
         End Try
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect.Click
+    Private Sub btnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect.Click
         Try
 
             Me.Enabled = False
@@ -444,7 +444,7 @@ Public Class FormMain
             Me.Enabled = True
         Catch ex As Exception
             Me.Enabled = True
-            Debug.Print("Button2_Click " & Err.Description)
+            Debug.Print("btnSelect_Click " & Err.Description)
         End Try
 
     End Sub
@@ -540,7 +540,7 @@ Public Class FormMain
     End Sub
 
 
-    Private Sub ListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles listPlayList.SelectedIndexChanged
+    Private Sub listPlayList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles listPlayList.SelectedIndexChanged
         checkCbox()
     End Sub
 
