@@ -215,19 +215,19 @@ Public Class FormMain
     Private ii As Long
     Private lastAlbum As String = ""
 
-    Function readArtWork(ByVal numTracks As Object, ByVal tracks As Object) As Long
+    Function readArtWork(ByVal trackNumber As Object, ByVal tracks As Object) As Long
         Dim pos As Integer = 0
         Try
-            Dim objs As Object = tracks.Item(numTracks)
-            Dim msg As String = numTracks & " : " & objs.Artist + " " + objs.Album + " " + objs.Name
+            Dim track As Object = tracks.Item(trackNumber)
+            Dim msg As String = trackNumber & " : " & track.Artist + " " + track.Album + " " + track.Name
             readArtWork = 0
 
-            If objs.album = "Betty" Then Debug.Print("")
+            If track.album = "Betty" Then Debug.Print("")
             '今回の処理がアートワーク削除でなく、アルバム名が""でない
             If cbDelete.Checked = False Then
-                If objs.album <> "" Then
+                If track.album <> "" Then
                     If cbTurbo.Checked Then
-                        If StrConv(lastAlbum, VbStrConv.Lowercase) = StrConv(objs.album, VbStrConv.Lowercase) Then
+                        If StrConv(lastAlbum, VbStrConv.Lowercase) = StrConv(track.album, VbStrConv.Lowercase) Then
                             Exit Function
                         End If
                     End If
@@ -236,9 +236,9 @@ Public Class FormMain
 
             '検索キーワードを作成
             Dim keyword As String = ""
-            If cbArtist.Checked Then keyword = objs.Artist
-            If cbAlbum.Checked Then keyword &= " " & objs.Album
-            If cbSong.Checked Then keyword &= " " & objs.name
+            If cbArtist.Checked Then keyword = track.Artist
+            If cbAlbum.Checked Then keyword &= " " & track.Album
+            If cbSong.Checked Then keyword &= " " & track.name
             If cbKeyword.Checked Then keyword = tbKeyword.Text
 
             ' main runs on the UI thread, so this is where a Stop click gets handled and sets
@@ -247,20 +247,20 @@ Public Class FormMain
 
             pos = 1
             'タイプは音楽ではない場合
-            If objs.Kind <> ITTrackKindFile Then
+            If track.Kind <> ITTrackKindFile Then
                 Exit Function
             End If
 
             'アーティスト名がない場合
-            If objs.artist = "" Then
+            If track.artist = "" Then
                 Exit Function
             End If
             ' Set only after the kind and artist checks, so a skipped track doesn't count as the
             ' album's one picture.
-            If cbTurbo.Checked And objs.album <> "" Then lastAlbum = objs.album
+            If cbTurbo.Checked And track.album <> "" Then lastAlbum = track.album
 
             'アートワークの検索結果
-            Dim Artwork As Object = objs.Artwork
+            Dim Artwork As Object = track.Artwork
             pos = 2
             ' Nothing means skip. No artwork means add one, unless in delete mode. When artwork
             ' exists and cbMisettei is unchecked, only item 1 is deleted and then replaced; in
@@ -279,7 +279,7 @@ Public Class FormMain
                     pos = 5
                     ' Adds whatever dlGoogleImage left in c:\google.jpg, which may be a random
                     ' folder picture.
-                    objs.AddArtworkFromFile("c:\google.jpg")
+                    track.AddArtworkFromFile("c:\google.jpg")
                 End If
             Else
                 If cbMisettei.Checked = False Then
@@ -295,14 +295,14 @@ Public Class FormMain
                         'WEB検索
                         dlGoogleImage(keyword)
                         pos = 8
-                        objs.AddArtworkFromFile("c:\google.jpg")
+                        track.AddArtworkFromFile("c:\google.jpg")
                     End If
                 End If
             End If
             pos = 9
-            tbArtist.Text = objs.artist
-            tbAlbum.Text = objs.album
-            tbSong.Text = objs.name
+            tbArtist.Text = track.artist
+            tbAlbum.Text = track.album
+            tbSong.Text = track.name
         Catch ex As Exception
             Debug.Print("readArtWork pos:" & pos & Err.Description)
             ' The busy code has to reach main, so the error number is returned instead of being
