@@ -56,7 +56,6 @@ Module modulecommon
 
     Public Sub makeFileList(ByVal path As String)
         Dim files() As String = GetFilesMostDeep(path, "*.jpg")
-        Dim strParam2 As String = String.Empty
         Dim k As Long = 0
         ' The list holds this folder's pictures alone, none of an earlier folder's.
         Erase filelist
